@@ -76,8 +76,8 @@ Module VisualConfig
             Select Case True
                 Case TypeOf ctrl Is Button : EstilizarBoton(DirectCast(ctrl, Button))
                 Case TypeOf ctrl Is TextBox : EstilizarTextBox(DirectCast(ctrl, TextBox))
-                Case TypeOf ctrl Is Label : EstilizarLabel(DirectCast(ctrl, Label))
                 Case TypeOf ctrl Is LinkLabel : EstilizarLinkLabel(DirectCast(ctrl, LinkLabel))
+                Case TypeOf ctrl Is Label : EstilizarLabel(DirectCast(ctrl, Label))
                 Case TypeOf ctrl Is ListView : EstilizarListView(DirectCast(ctrl, ListView))
                 Case TypeOf ctrl Is Panel : EstilizarPanel(DirectCast(ctrl, Panel))
                 Case TypeOf ctrl Is ComboBox : EstilizarComboBox(DirectCast(ctrl, ComboBox))
