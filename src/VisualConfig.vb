@@ -200,7 +200,6 @@ Module VisualConfig
         ' Every ListView is forced into Details view with full-row selection and grid lines,
         ' whatever view the designer set.
         lv.View = View.Details
-        If Not lv.OwnerDraw Then lv.OwnerDraw = False
     End Sub
 
     Private Sub EstilizarPanel(pnl As Panel)
